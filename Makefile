@@ -1,0 +1,13 @@
+NUGET_PACKAGES := $(shell dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
+RUNNER := $(NUGET_PACKAGES)xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+
+build:
+	dotnet build tests -nologo
+
+test: build
+	xvfb-run -a mono $(RUNNER) tests/bin/Debug/net48/WindowsApplication1.Tests.dll -noshadow
+
+run: build
+	mono src/bin/Debug/net48/WindowsApplication1.exe
+
+.PHONY: build test run
