@@ -12,14 +12,14 @@ Module Module1
     ''' arg2 takes FT_OPEN_BY_SERIAL_NUMBER or FT_OPEN_BY_DESCRIPTION and decides how the driver
     ''' matches arg1.
     ''' </summary>
-    Declare Function FT_OpenEx Lib "FTD2XX.DLL" (ByRef arg1 As String, ByVal arg2 As Integer, ByRef lngHandle As Integer) As Integer
+    Declare Function FT_OpenEx Lib "FTD2XX.DLL" (<MarshalAs(UnmanagedType.VBByRefStr)> ByRef arg1 As String, ByVal arg2 As Integer, ByRef lngHandle As Integer) As Integer
     Declare Function FT_Close Lib "FTD2XX.DLL" (ByVal lngHandle As Integer) As Integer
     ''' <summary>
     ''' The driver writes up to lngBufferSize bytes into lpszBuffer, so the string must hold at
     ''' least that many characters. lngBytesReturned gives how many actually arrived.
     ''' </summary>
-    Declare Function FT_Read Lib "FTD2XX.DLL" (ByVal lngHandle As Integer, ByRef lpszBuffer As String, ByVal lngBufferSize As Integer, ByRef lngBytesReturned As Integer) As Integer
-    Declare Function FT_Write Lib "FTD2XX.DLL" (ByVal lngHandle As Integer, ByRef lpszBuffer As String, ByVal lngBufferSize As Integer, ByRef lngBytesWritten As Integer) As Integer
+    Declare Function FT_Read Lib "FTD2XX.DLL" (ByVal lngHandle As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszBuffer As String, ByVal lngBufferSize As Integer, ByRef lngBytesReturned As Integer) As Integer
+    Declare Function FT_Write Lib "FTD2XX.DLL" (ByVal lngHandle As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszBuffer As String, ByVal lngBufferSize As Integer, ByRef lngBytesWritten As Integer) As Integer
     ''' <summary>
     ''' Same entry point as FT_Write, but the buffer is an Integer passed by reference, so the
     ''' driver reads the Integer's own four bytes. With lngBufferSize 1 only the first of them, the

@@ -39,4 +39,66 @@ Public Class Form1Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub UsbOpenThenButton3ReadsTheEchoedOne()
+        Using form As Form1 = ShownForm()
+            form.Button5.PerformClick()
+            form.Button3.PerformClick()
+            form.Button8.PerformClick()
+            Assert.Contains("SetBaudRate to 19200", form.ListBox2.Items.Cast(Of String)())
+            Assert.Contains(" empf1", form.ListBox1.Items.Cast(Of String)())
+            Assert.Equal("1", form.Label3.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SendenStartenThenBeendenSendsAndReceivesA()
+        Using form As New Form1(), stopper As New Timer() With {.Interval = 300}
+            ' The 1 ms timers keep a DoEvents loop from returning, so the form runs its own loop.
+            AddHandler form.Shown, Sub()
+                                       form.Button5.PerformClick()
+                                       form.Button7.PerformClick()
+                                       stopper.Start()
+                                   End Sub
+            AddHandler stopper.Tick, Sub()
+                                         stopper.Stop()
+                                         form.Button2.PerformClick()
+                                         form.Button8.PerformClick()
+                                         form.Close()
+                                     End Sub
+            Application.Run(form)
+            Dim items = form.ListBox1.Items.Cast(Of String)()
+            Assert.Contains("sendenA", items)
+            Assert.Contains("EmpfangA", items)
+            Assert.Equal("gesendete Daten sind 0", items.Last())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UsbCloseAfterUsbOpenCloses()
+        Using form As Form1 = ShownForm()
+            form.Button5.PerformClick()
+            form.Button8.PerformClick()
+            Assert.Equal({"SetBaudRate to 19200", "Closed "}, form.ListBox2.Items.Cast(Of String)())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CallsWithoutTheDeviceReportErrors()
+        Using form As Form1 = ShownForm()
+            form.Button5.PerformClick()
+            form.Button5.PerformClick()
+            form.Button8.PerformClick()
+            Assert.Contains("Fehler bei Aufruf: FT_OpenEx", form.ListBox1.Items.Cast(Of String)())
+
+            form.Button3.PerformClick()
+            Assert.Contains("Startsignal war fehlerhaft", form.ListBox2.Items.Cast(Of String)())
+            Assert.Contains("FT_Read Fehler = 1", form.ListBox1.Items.Cast(Of String)())
+
+            form.ListBox2.Items.Clear()
+            form.Button8.PerformClick()
+            Assert.Equal({"Close Failed", "Closed "}, form.ListBox2.Items.Cast(Of String)())
+        End Using
+    End Sub
+
 End Class
