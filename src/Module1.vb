@@ -101,9 +101,9 @@ Module Module1
     Sub FT_Error_Report(ByRef ErrStr As String, ByRef PortStatus As Integer)
 
         ' a is ErrStr plus the text for the code, e.g. "Open" with status 2 gives "Open - Device
-        ' Not Found".
+        ' Not Found"; it is handed back through ErrStr.
         Dim a As String
-        ' FT_OK and any code outside 1 to 18 match no Case, so a stays Nothing.
+        ' FT_OK and any code outside 1 to 18 match no Case, so a stays Nothing and ErrStr comes back Nothing.
         Select Case PortStatus
             Case FT_INVALID_HANDLE
                 a = ErrStr + " - Invalid Handle"
@@ -142,6 +142,7 @@ Module Module1
             Case FT_OTHER_ERROR
                 a = ErrStr + " - other error"
         End Select
+        ErrStr = a
 
     End Sub
 
