@@ -103,7 +103,8 @@ Module Module1
         ' a is ErrStr plus the text for the code, e.g. "Open" with status 2 gives "Open - Device
         ' Not Found"; it is handed back through ErrStr.
         Dim a As String
-        ' FT_OK and any code outside 1 to 18 match no Case, so a stays Nothing and ErrStr comes back Nothing.
+        ' FT_OK and any code outside 1 to 18 match no Case, so a stays Nothing and ErrStr
+        ' comes back Nothing.
         Select Case PortStatus
             Case FT_INVALID_HANDLE
                 a = ErrStr + " - Invalid Handle"
