@@ -38,7 +38,7 @@ Public Class Form1
     Dim flTimedout As Boolean
     Dim flFatalError As Boolean
     Dim flFailed As Boolean
-    Dim strReadBuffer As Char
+    Dim strReadBuffer As String
     Dim lngTotalBytesRead As Integer
     Dim empfang As Byte
     Dim testing As String
@@ -241,13 +241,13 @@ wait:
             flTimedout = False
             flFatalError = False
             lngTotalBytesRead = 0
-            strReadBuffer = ""
+            strReadBuffer = Space(FT_RxBytes)
 
             Do
                 lngBytesRead = 0
 
 
-                ' Requests exactly the bytes reported waiting into a single Char buffer.
+                ' Requests exactly the bytes reported waiting into a buffer that holds them all.
                 ftStatus = FT_Read(lngHandle, strReadBuffer, FT_RxBytes, lngBytesRead)
 
                 If ftStatus = FT_OK Then
@@ -263,9 +263,9 @@ wait:
                 Else
                     ListBox1.Items.Add("lesen problem")
                 End If
-                ' Val takes the leading digit of the received character; a non-digit gives 0, so
-                ' empfang stays within 0 to 9.
-                empfang = Val(strReadBuffer)
+                ' Val takes the leading digit of the first received character; a non-digit gives 0,
+                ' so empfang stays within 0 to 9.
+                empfang = Val(Mid(strReadBuffer, 1, 1))
 
                 ' An IO error is treated like success here; zero bytes read counts as a timeout.
                 If (ftStatus = FT_OK) Or (ftStatus = FT_IO_ERROR) Then
@@ -352,7 +352,7 @@ wait:
             flTimedout = False
             flFatalError = False
             lngTotalBytesRead = 0
-            strReadBuffer = ""
+            strReadBuffer = Space(FT_RxBytes)
 
             Do
                 lngBytesRead = 0
@@ -376,7 +376,7 @@ wait:
                 Else
                     ListBox1.Items.Add("lesen problem")
                 End If
-                empfang = Val(strReadBuffer)
+                empfang = Val(Mid(strReadBuffer, 1, 1))
 
                 If (ftStatus = FT_OK) Or (ftStatus = FT_IO_ERROR) Then
 

@@ -44,10 +44,15 @@ Public Class Form1Tests
         Using form As Form1 = ShownForm()
             form.Button5.PerformClick()
             form.Button3.PerformClick()
-            form.Button8.PerformClick()
             Assert.Contains("SetBaudRate to 19200", form.ListBox2.Items.Cast(Of String)())
             Assert.Contains(" empf1", form.ListBox1.Items.Cast(Of String)())
             Assert.Equal("1", form.Label3.Text)
+
+            ' A reply of several bytes is read whole.
+            Module1.FT_Write(lngHandle, "23", 2, 0)
+            form.Button3.PerformClick()
+            form.Button8.PerformClick()
+            Assert.Contains(" empf231", form.ListBox1.Items.Cast(Of String)())
         End Using
     End Sub
 
@@ -57,6 +62,7 @@ Public Class Form1Tests
             ' The 1 ms timers keep a DoEvents loop from returning, so the form runs its own loop.
             AddHandler form.Shown, Sub()
                                        form.Button5.PerformClick()
+                                       Module1.FT_Write(lngHandle, "BC", 2, 0)
                                        form.Button7.PerformClick()
                                        stopper.Start()
                                    End Sub
@@ -69,6 +75,7 @@ Public Class Form1Tests
             Application.Run(form)
             Dim items = form.ListBox1.Items.Cast(Of String)()
             Assert.Contains("sendenA", items)
+            Assert.Contains("EmpfangBCA", items)
             Assert.Contains("EmpfangA", items)
             Assert.Equal("gesendete Daten sind 0", items.Last())
         End Using
