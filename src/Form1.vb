@@ -320,6 +320,7 @@ wait:
             ListBox1.Items.Add("Status war fehlerhaft")
         End If
 
+        i = 0
         Do
 
             ftStatus = FT_GetStatus(lngHandle, FT_RxBytes, FT_TxBytes, lngevent_get_stat)
@@ -334,7 +335,7 @@ wait:
 
             End If
 
-            ' i is not reset here, so polls continue counting from the last Timer2 round.
+            ' i is reset for each click, so the limit is 4000 polls per reply.
             i = i + 1
             If i > 4000 Then
                 ListBox1.Items.Add("Lesen abgebrochen")
