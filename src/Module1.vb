@@ -1,7 +1,7 @@
 Module Module1
     'impor section for the relevant DLL's
     'entry points into the DLL's
-    Declare Function FT_ListDevices Lib "FTD2XX.DLL" (ByVal arg1 As Integer, ByRef arg2 As String, ByVal dwFlags As Integer) As Integer
+    Declare Function FT_ListDevices Lib "FTD2XX.DLL" (ByVal arg1 As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef arg2 As String, ByVal dwFlags As Integer) As Integer
     ''' <summary>
     ''' Same entry point as FT_ListDevices, but arg1 is passed by reference so the driver can write
     ''' the device count back into it.
