@@ -106,7 +106,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If 0 <> FT_GetNumDevices(lngNumDevices, vbNullString, &H80000000) Then
+        If FT_OK <> FT_GetNumDevices(lngNumDevices, vbNullString, FT_LIST_BY_NUMBER_ONLY) Then
 
             ListBox2.Items.Add("Fehler bei Aufruf: FT_GetNumDevices funktionierte nicht")
 
@@ -130,9 +130,8 @@ Public Class Form1
         ' The description is null-terminated for the native driver call.
         strBeschreibung = "FT232R USB UART" & vbNullChar
 
-        ' Flag 2 opens the device by its description string; on failure lngHandle is not usable by
-        ' later calls.
-        If 0 <> FT_OpenEx(strBeschreibung, 2, lngHandle) Then
+        ' On failure lngHandle is not usable by later calls.
+        If FT_OK <> FT_OpenEx(strBeschreibung, FT_OPEN_BY_DESCRIPTION, lngHandle) Then
             ListBox1.Items.Add("Fehler bei Aufruf: FT_OpenEx")
 
         Else
@@ -143,17 +142,17 @@ Public Class Form1
             Else
                 ListBox2.Items.Add("SetBaudRate to 19200")
             End If
-            If 0 <> FT_SetDataCharacteristics(lngHandle, FT_BITS_8, FT_STOP_BITS_1, FT_PARITY_NONE) Then
+            If FT_OK <> FT_SetDataCharacteristics(lngHandle, FT_BITS_8, FT_STOP_BITS_1, FT_PARITY_NONE) Then
                 ListBox2.Items.Add("SetDataCharacteristics Failed")
 
             End If
-            If 0 <> FT_SetFlowControl(lngHandle, FT_FLOW_NONE, 0, 0) Then
+            If FT_OK <> FT_SetFlowControl(lngHandle, FT_FLOW_NONE, 0, 0) Then
                 ListBox2.Items.Add("SetFlowControl Failed")
 
             End If
             ' 5000 ms read timeout, so one FT_Read can block the UI thread for up to five seconds;
             ' 0 leaves the write timeout at the driver default.
-            If 0 <> FT_SetTimeouts(lngHandle, 5000, 0) Then
+            If FT_OK <> FT_SetTimeouts(lngHandle, 5000, 0) Then
                 ListBox2.Items.Add("SetFlowControl Failed")
 
             End If
@@ -169,7 +168,7 @@ Public Class Form1
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         ' Closed is logged even when FT_Close failed.
-        If 0 <> FT_Close(lngHandle) Then
+        If FT_OK <> FT_Close(lngHandle) Then
             ListBox2.Items.Add("Close Failed")
         End If
 
@@ -195,7 +194,7 @@ Public Class Form1
             strWriteBuffer = "A"c
 
             lngBytesWritten = 0
-            If 0 <> FT_Write(lngHandle, strWriteBuffer, 1, lngBytesWritten) Then
+            If FT_OK <> FT_Write(lngHandle, strWriteBuffer, 1, lngBytesWritten) Then
 
                 ListBox2.Items.Add("Startsignal war fehlerhaft")
             End If
@@ -203,7 +202,7 @@ Public Class Form1
             flTimedout = False
             flFatalError = False
 
-            If 0 <> FT_GetQueueStatus(lngHandle, FT_RxBytes) Then
+            If FT_OK <> FT_GetQueueStatus(lngHandle, FT_RxBytes) Then
 
                 ListBox1.Items.Add("Status war fehlerhaft")
             End If
@@ -308,14 +307,14 @@ wait:
         lngBytesWritten = 0
 
 
-        If 0 <> FT_Write(lngHandle, strWriteBuffer, 1, lngBytesWritten) Then
+        If FT_OK <> FT_Write(lngHandle, strWriteBuffer, 1, lngBytesWritten) Then
             ListBox2.Items.Add("Startsignal war fehlerhaft")
         End If
 
         flTimedout = False
         flFatalError = False
 
-        If 0 <> FT_GetQueueStatus(lngHandle, FT_RxBytes) Then
+        If FT_OK <> FT_GetQueueStatus(lngHandle, FT_RxBytes) Then
 
             ListBox1.Items.Add("Status war fehlerhaft")
         End If
