@@ -397,7 +397,7 @@ wait:
             If (Not flTimedout) And (Not flFatalError) Then
                 ' On success x becomes 1, which also shortens the next Timer2 batch to 99 rounds.
                 x = Convert.ToDouble(CStr(strWriteBuffer))
-                Label3.Text = (CStr(x))
+                Label3.Text = CStr(x)
 
                 ListBox1.Items.Add(" empf" & strReadBuffer)
 
